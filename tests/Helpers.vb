@@ -31,8 +31,8 @@ Module Helpers
 
     ''' <summary>
     ''' Clicks the menu item of that name and answers the modal forms that it opens, in order:
-    ''' an answer is a button's text, "=" and the text to type before OK, Open or Save, or an
-    ''' Action(Of Form). Fails unless every answer was used.
+    ''' an answer is a button's text, "=" and the text to type before OK, Open or Save, or a
+    ''' Sub(o As Form). Fails unless every answer was used.
     ''' </summary>
     Sub Click(ByVal f As frmTEXT, ByVal name As String, ByVal ParamArray answers() As Object)
         Dim item As ToolStripItem = Nothing
@@ -51,6 +51,7 @@ Module Helpers
                 For Each o As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
                     If o.Modal AndAlso o.Visible AndAlso Not answered.Contains(o) Then
                         answered.Add(o)
+                        Raise(o, "OnActivated", EventArgs.Empty)    ' no window manager activates it here
                         Said.Add(Describe(o))
                         If queue.Count = 0 Then o.Close() : Continue For
                         Answer(o, queue.Dequeue())
@@ -67,6 +68,11 @@ Module Helpers
         Assert.True(queue.Count = 0, name & " left answers: " & String.Join(" / ", Said))
     End Sub
 
+    ''' <summary>Raises an event of the control through its On method, as a key or a click does.</summary>
+    Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
+        c.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
     Private Function Describe(ByVal o As Form) As String
         Dim text = o.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If text IsNot Nothing Then Return o.Text & ": " & CStr(text.GetValue(o))
@@ -74,8 +80,8 @@ Module Helpers
     End Function
 
     Private Sub Answer(ByVal o As Form, ByVal answer As Object)
-        If TypeOf answer Is Action(Of Form) Then
-            CType(answer, Action(Of Form))(o)
+        If TypeOf answer Is [Delegate] Then
+            CType(answer, [Delegate]).DynamicInvoke(o)
             Return
         End If
         Dim buttons = o.Controls.OfType(Of Button)()
