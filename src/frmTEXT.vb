@@ -1624,7 +1624,7 @@ L0:
                 NOSTRAN(TEK1) = True
             Next
 
-            KOSTRA = 1
+            KOSTRA = OTSTRA
         End If
 
         If NOSTRAN(KOSTRA) Then
@@ -1638,7 +1638,7 @@ L0:
         End If
 
         KOSTRA += 1
-        ev.HasMorePages = (KOSTRA <= HIPAGE)    'закончили страницу
+        ev.HasMorePages = (KOSTRA <= HIPAGE And KOSTRA <= DOSTRA)    'закончили страницу
 
     End Sub
 
