@@ -344,7 +344,7 @@ Public Class frmTEXT
         mnuOTMENA.Enabled = True
 
         BLOKSEL = txtRED.SelectionStart
-        BLOKDLI = txtRED.SelectionLength
+        BLOKDLI = Len(txtRED.SelectedText)
         BLOKSTR = txtRED.SelectedText
         REDTEXT = Mid(txtRED.Text, 1, BLOKSEL) & Mid(txtRED.Text, BLOKSEL + BLOKDLI + 1)
         My.Computer.Clipboard.Clear()
@@ -367,7 +367,7 @@ Public Class frmTEXT
         mnuOTMENA.Enabled = True
 
         BLOKSEL = txtRED.SelectionStart
-        BLOKDLI = txtRED.SelectionLength
+        BLOKDLI = Len(txtRED.SelectedText)
         REDTEXT = Mid(txtRED.Text, 1, BLOKSEL) & Mid(txtRED.Text, BLOKSEL + BLOKDLI + 1)
         IZM = True
         txtRED.Text = REDTEXT
@@ -404,7 +404,7 @@ Public Class frmTEXT
         mnuOTMENA.Enabled = True
 
         BLOKSEL = txtRED.SelectionStart
-        BLOKDLI = txtRED.SelectionLength
+        BLOKDLI = Len(txtRED.SelectedText)
         REDTEXT = Mid(txtRED.Text, 1, BLOKSEL) & BLOKSTR & Mid(txtRED.Text, BLOKSEL + BLOKDLI + 1)
         IZM = True
         txtRED.Text = REDTEXT
@@ -427,7 +427,7 @@ Public Class frmTEXT
         Dim PRIZ As Integer
 
         BLOKSEL = txtRED.SelectionStart
-        BLOKDLI = txtRED.SelectionLength
+        BLOKDLI = Len(txtRED.SelectedText)
         BLOKSTR = txtRED.SelectedText
         If BLOKDLI = 0 Or BLOKSTR = "" Then     'нечего перекодировать
             MsgBox("Блок не отмечен!", MsgBoxStyle.Information)
@@ -455,7 +455,7 @@ Public Class frmTEXT
         Dim IU As Int16
         Dim BLOKINV As String
         BLOKSEL = txtRED.SelectionStart
-        BLOKDLI = txtRED.SelectionLength
+        BLOKDLI = Len(txtRED.SelectedText)
         Dim BLOKISX As String = txtRED.SelectedText
 
         If BLOKDLI = 0 Or BLOKISX = "" Then     'нечего перекодировать
@@ -500,7 +500,7 @@ Public Class frmTEXT
         Dim IU As Int16
         Dim BLOKINV As String
         BLOKSEL = txtRED.SelectionStart
-        BLOKDLI = txtRED.SelectionLength
+        BLOKDLI = Len(txtRED.SelectedText)
         Dim BLOKISX As String = txtRED.SelectedText
 
         If BLOKDLI = 0 Or BLOKISX = "" Then     'нечего перекодировать
@@ -1857,6 +1857,10 @@ L0:
             End If
 
         Loop While INSE > 0
+        If IF1 <= Len(STWOR) Then   'ПОСЛЕДНЯЯ СТРОКА БЕЗ CR+LF
+            NOSTR += 1
+            SRASTRO(NOSTR) = Mid(STWOR, IF1)
+        End If
 
         KOSTR = NOSTR       'ЧИСЛО ВАЛЯВШЕХСЯ СТРОК
         STWOR = ""          'ОЧИСТКА СТРОКИ
