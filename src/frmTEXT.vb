@@ -42,9 +42,12 @@ Public Class frmTEXT
     Dim TEKPAP As String
     Dim IMAFIL As String
     Dim IMF As String
+    Dim STARIMF As String       'файл, кодировка и шифрование до загрузки
+    Dim STARKOD As Int16
+    Dim STARWIF As Boolean
     Dim BAZASTRO As String
     Dim LINSTRO As String
-    Dim KURS As System.Drawing.Bitmap = My.Resources.kursor9x20
+    Dim KURS As IntPtr = My.Resources.kursor9x20.GetHbitmap   'один на всё время работы
     Dim ISTR() As Byte          'здесь искомая строка
     Dim BAIT() As Byte          'здесь строка ключа
 
@@ -149,6 +152,7 @@ Public Class frmTEXT
                 Cancel = True
             ElseIf V = vbYes Then
                 ZAPIS()
+                Cancel = IZM        'не записано - не выходим
             End If
         End If
         eventArgs.Cancel = Cancel
@@ -182,7 +186,7 @@ Public Class frmTEXT
 
         HideCaret()   'убираем курсор
         DestroyCaret()   'уничтожаем курсор
-        CreateCaret(txtRED.Handle, KURS.GetHbitmap, 9, 20)
+        CreateCaret(txtRED.Handle, KURS, 9, 20)
         ShowCaret(txtRED.Handle)    'показываем курсор
 
     End Sub
@@ -552,9 +556,11 @@ Public Class frmTEXT
                 Exit Sub
             ElseIf V = vbYes Then
                 ZAPIS()
+                If IZM Then Exit Sub 'не записано - текст не теряем
             End If
         End If
 
+        KODIR = 0
         Select Case KODIR
             Case Is < 0
                 KODI = "UTF8"
@@ -569,7 +575,8 @@ Public Class frmTEXT
         txtRED.Text = ""        'ликвидируем все пробелы (хз зачем?)
         lblFAIL.Text = IMF
         ToolTip1.SetToolTip(lblFAIL, IMF)
-        KODIR = 0
+        WIFR = False            'файл НЕзашифрован
+        KOWIF = ""
         IZM = False
         RAZBOR()
         Me.Text = " 'editext' - Простой текстовый редактор"
@@ -588,6 +595,7 @@ Public Class frmTEXT
                 Exit Sub
             ElseIf V = vbYes Then
                 ZAPIS()
+                If IZM Then Exit Sub 'не записано - текст не теряем
             End If
         End If
 
@@ -615,6 +623,7 @@ Public Class frmTEXT
                 Exit Sub
             ElseIf V = vbYes Then
                 ZAPIS()
+                If IZM Then Exit Sub 'не записано - текст не теряем
             End If
         End If
 
@@ -642,6 +651,7 @@ Public Class frmTEXT
                 Exit Sub
             ElseIf V = vbYes Then
                 ZAPIS()
+                If IZM Then Exit Sub 'не записано - текст не теряем
             End If
         End If
 
@@ -669,6 +679,7 @@ Public Class frmTEXT
                 Exit Sub
             ElseIf V = vbYes Then
                 ZAPIS()
+                If IZM Then Exit Sub 'не записано - текст не теряем
             End If
         End If
 
@@ -760,7 +771,7 @@ Public Class frmTEXT
         If IMF = "" Then
             VYBORFILE(2, "Сохранить как есть")
         End If
-        If IMAFIL <> "" Then
+        If IMF <> "" Then
             ZAPIS()
         End If
         KURSOR()
@@ -771,6 +782,9 @@ Public Class frmTEXT
 
         Dim RASH As String
         IMAFIL = IMF
+        STARIMF = IMF           'для отката неудавшейся загрузки
+        STARKOD = KODIR
+        STARWIF = WIFR
 
         If FF = 1 Then
             If IMF <> "" Then
@@ -885,7 +899,7 @@ Public Class frmTEXT
         Dim DLINA As Long = FileLen(IMF)
         If DLINA > 2000000000 Then
             MsgBox("Размер файла больше допустимого", MsgBoxStyle.Critical)
-            Exit Sub
+            GoTo L1
         End If
 
         Dim RASH As String = System.IO.Path.GetExtension(IMF)
@@ -895,7 +909,7 @@ Public Class frmTEXT
         If RASH = ".edt" Then       'зашифрованный файл
             If DLINA < 37 Then
                 MsgBox("Размер файла меньше допустимого", MsgBoxStyle.Critical)
-                Exit Sub
+                GoTo L1
             End If
             FileOpen(NOMF, IMF, OpenMode.Binary)
             BUF = Space(4)
@@ -903,7 +917,7 @@ Public Class frmTEXT
             If BUF <> "EDT5" Then
                 MsgBox("Неверная сигнатура", MsgBoxStyle.Critical)
                 FileClose(NOMF)
-                Exit Sub
+                GoTo L1
             End If
             BUF = Space(32)
             FileGet(NOMF, BUF)
@@ -911,7 +925,7 @@ Public Class frmTEXT
                 KOWIF = InputBox("Введите пароль длиной от 6 до 18 символов:", "Ввод пароля", "")
                 If KOWIF = "" Then
                     FileClose(NOMF)
-                    Exit Sub
+                    GoTo L1
                 End If
                 If Len(KOWIF) > 5 And Len(KOWIF) < 19 Then
                     TEKST = GETXEW(KOWIF)
@@ -957,7 +971,7 @@ Public Class frmTEXT
             RASH = "Файл содержит нечитаемые символы и не может быть загружен в редактор." & vbCr
             RASH &= "Проверьте корректность выбранной кодировки!"
             MsgBox(RASH, MsgBoxStyle.Information)
-            Exit Sub
+            GoTo L1
         End If
 
         txtRED.Text = TEKST
@@ -989,6 +1003,10 @@ Public Class frmTEXT
 L0:
         MsgBox("Ошибка доступа при чтении файла", MsgBoxStyle.Critical)
         FileClose()
+L1:     'не загрузили - остаемся с прежним файлом
+        IMF = STARIMF
+        KODIR = STARKOD
+        WIFR = STARWIF
 
     End Sub
 
@@ -1011,6 +1029,12 @@ L0:
         Dim NOMF As Integer
         Dim BUF As String
         Dim TEKST As String = txtRED.Text
+        If IMF = "" Then
+            VYBORFILE(2, "Сохранить как есть")      'новый текст - спрашиваем имя
+        End If
+        If IMF = "" Then
+            Exit Sub
+        End If
 
         If WIFR = True Then
             If KOWIF = "" Then
@@ -1327,7 +1351,7 @@ L0:
 
         BLOKSEL = txtRED.SelectionStart     '----вспоминаем
         ZAPROSTR()      'задаем параметры замены
-        If POISKADD = "" Then
+        If POISKADD = "" Or ZAMENADD = "" Then
             Exit Sub
         End If
 
@@ -1344,7 +1368,7 @@ L0:
                     Handles mnuBEZZ.Click
 
         ZAPROSTR()      'задаем параметры замены
-        If POISKADD = "" Then
+        If POISKADD = "" Or ZAMENADD = "" Then
             Exit Sub
         End If
 
@@ -2007,9 +2031,9 @@ L0:
         Do          'ЗАМЕНА LF НА CRLF
             IF0 = InStr(IF1, STWOR, vbLf)
             If IF0 > 0 Then
-                If IF0 > IF1 Then
+                If IF0 >= IF1 Then      'пустые строки тоже, CR перед LF не удваиваем
                     NHST += 1
-                    STWOR0 = STWOR0 + Trim(Mid(STWOR, IF1, IF0 - IF1)) + vbCrLf
+                    STWOR0 = STWOR0 + Trim(Mid(STWOR, IF1, IF0 - IF1).TrimEnd(vbCr)) + vbCrLf
                 End If
                 IF1 = IF0 + 1  'СЛЕДУЮЩЕЕ
             End If

@@ -51,6 +51,23 @@ Public Class FileTests
     End Sub
 
     <Theory>
+    <InlineData("mnuOPENUNIC", ".txt", "OK")>
+    <InlineData("mnuOPENKODI", ".edt", "=")>
+    Sub RefusedOpenKeepsTheFileAndItsEncoding(ByVal item As String, ByVal extension As String, ByVal answer As String)
+        Dim name = Written(Ansi.GetBytes("было"))
+        Dim refused = Written(Ansi.GetBytes("EDT5").Concat(New Byte(40) {}).ToArray(), extension)
+        Using f = NewForm()
+            Click(f, "mnuOPEN", "=" & name)
+            f.txtRED.Text = "стало"
+            Click(f, item, "No", "=" & refused, answer)
+            Assert.Equal("стало", f.txtRED.Text)
+            Click(f, "mnuSAVE")
+            Assert.Equal(Ansi.GetBytes("стало"), File.ReadAllBytes(name))
+            Assert.Equal(45, File.ReadAllBytes(refused).Length)
+        End Using
+    End Sub
+
+    <Theory>
     <InlineData("mnuSAVEAS", "windows-1251", "ANSI")>
     <InlineData("mnuSAVEUTF", "utf-8", "UTF8")>
     <InlineData("mnuSAVEUNIC", "utf-16", "UNIC")>
@@ -73,6 +90,7 @@ Public Class FileTests
             Click(f, "mnuSAVE", "=" & name)
             f.txtRED.Text = "два"
             Assert.EndsWith("|* ", f.lblKOOR.Text)
+            Click(f, "mnuSAVEUTF", "Cancel")
             Click(f, "mnuSAVE")
             Assert.Equal(Ansi.GetBytes("два"), File.ReadAllBytes(name))
             Assert.EndsWith("|  ", f.lblKOOR.Text)
@@ -97,6 +115,11 @@ Public Class FileTests
             Assert.Equal("editext: Неверный пароль", Said(2))
             Assert.Equal(text, f.txtRED.Text)
             Assert.Equal("WIFR", f.lblKOD.Text)
+            Click(f, "mnuNEW")
+            f.txtRED.Text = "открытый"
+            Dim plain = TempFile(".txt")
+            Click(f, "mnuSAVE", "=" & plain)
+            Assert.Equal(Ansi.GetBytes("открытый"), File.ReadAllBytes(plain))
         End Using
         Using f = NewForm()
             Click(f, "mnuOPENKODI", "=" & name, "=")
@@ -141,6 +164,23 @@ Public Class FileTests
                 Assert.Equal("", f.txtRED.Text)
                 Assert.Equal(Ansi.GetBytes("стало"), File.ReadAllBytes(name))
             End If
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("mnuNEW")>
+    <InlineData("mnuEXIT")>
+    <InlineData("mnuOPEN")>
+    Sub NewTextIsSavedUnderANameOrKept(ByVal item As String)
+        Dim name = TempFile(".txt")
+        Using f = NewForm()
+            f.txtRED.Text = "новое"
+            Click(f, item, "Yes", "Cancel")
+            Assert.Equal(2, Said.Count)
+            Assert.Equal("новое", f.txtRED.Text)
+            Assert.True(f.Visible)
+            Click(f, item, "Yes", "=" & name)
+            Assert.Equal(Ansi.GetBytes("новое"), File.ReadAllBytes(name))
         End Using
     End Sub
 

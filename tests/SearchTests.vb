@@ -34,6 +34,8 @@ Public Class SearchTests
             Click(f, "mnuZAMEN", "=а-б", "=я", "Yes", "Yes", "OK")
             Assert.Equal("а-в" & vbTab & " я а-в" & vbTab & " я", f.txtRED.Text)
             Assert.Equal("Поиск строки: Строка не найдена", Said.Last())
+            Click(f, "mnuZAMEN", "=я", "Cancel")
+            Assert.Equal(2, Said.Count)
         End Using
     End Sub
 
@@ -44,6 +46,8 @@ Public Class SearchTests
             Click(f, "mnuBEZZ", "=[:]", "=; ", "OK")
             Assert.Equal("раз; два; три", f.txtRED.Text)
             Assert.Equal("Замена строк: Заменено 2 раз", Said.Last())
+            Click(f, "mnuBEZZ", "=два", "Cancel")
+            Assert.Equal("раз; два; три", f.txtRED.Text)
         End Using
     End Sub
 

@@ -106,11 +106,11 @@ Public Class ServiceTests
     <Fact>
     Sub UnixLineEndsToCrLf()
         Using f = NewForm()
-            f.txtRED.Text = "раз" & vbLf & "два" & vbLf & "три"
+            f.txtRED.Text = "раз" & vbLf & vbLf & "два" & vbCrLf & "три"
             Click(f, "mnuFORMAT", "No")
-            Assert.Equal("раз" & vbLf & "два" & vbLf & "три", f.txtRED.Text)
+            Assert.Equal("раз" & vbLf & vbLf & "два" & vbCrLf & "три", f.txtRED.Text)
             Click(f, "mnuFORMAT", "Yes")
-            Assert.Equal("раз" & vbCrLf & "два" & vbCrLf & "три", f.txtRED.Text)
+            Assert.Equal("раз" & vbCrLf & vbCrLf & "два" & vbCrLf & "три", f.txtRED.Text)
         End Using
     End Sub
 
