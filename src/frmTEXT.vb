@@ -768,12 +768,7 @@ Public Class frmTEXT
                         Handles mnuSAVE.Click
 
         BLOKSEL = txtRED.SelectionStart
-        If IMF = "" Then
-            VYBORFILE(2, "Сохранить как есть")
-        End If
-        If IMF <> "" Then
-            ZAPIS()
-        End If
+        ZAPIS()         'имя нового текста спрашивает ZAPIS
         KURSOR()
 
     End Sub
