@@ -8,24 +8,19 @@ Public Declare Sub CopyMemory2 Lib "kernel32.dll" Alias "RtlMoveMemory" (ByRef l
 ''' matching cv function reads them back only under the same code page.
 ''' </summary>
 Public Function mki(ByVal VARI As Short) As String
-	Dim B() As Byte
 	' Bytes follow machine order; on x86, mki(258) gives bytes 02 01.
 	mki = System.Text.Encoding.Default.GetString(BitConverter.GetBytes(VARI))
 End Function
 Public Function mkl(ByVal VARL As Integer) As String
-	Dim B() As Byte
 	mkl = System.Text.Encoding.Default.GetString(BitConverter.GetBytes(VARL))
 End Function
 Public Function mkv(ByVal VARV As Long) As String
-	Dim B() As Byte
 	mkv = System.Text.Encoding.Default.GetString(BitConverter.GetBytes(VARV))
 End Function
 Public Function mks(ByVal VARS As Single) As String
-	Dim B() As Byte
 	mks = System.Text.Encoding.Default.GetString(BitConverter.GetBytes(VARS))
 End Function
 Public Function mkd(ByVal VARD As Double) As String
-	Dim B() As Byte
 	mkd = System.Text.Encoding.Default.GetString(BitConverter.GetBytes(VARD))
 End Function
 Public Function mkc(ByVal VARD As Decimal) As String
@@ -35,7 +30,6 @@ Public Function mkc(ByVal VARD As Decimal) As String
 	mkc = S
 End Function
 Public Function mkt(ByVal VART As Date) As String
-	Dim B() As Byte
 	mkt = System.Text.Encoding.Default.GetString(BitConverter.GetBytes(VART.ToOADate))
 End Function
 Public Function cvi(ByVal STRI As String) As Short
@@ -119,7 +113,6 @@ Public Sub BYTE2STR(ByVal MASSIV() As Byte, ByRef STRO As String)
     STRO = System.Text.Encoding.Default.GetString(MASSIV)
 End Sub
 Public Sub STR2BYTE(ByVal STRO As String, ByRef MASSIV() As Byte)
-    Dim B() As Byte = System.Text.Encoding.Default.GetBytes(STRO)
-    MASSIV = B
+    MASSIV = System.Text.Encoding.Default.GetBytes(STRO)
 End Sub
 End Module
