@@ -141,7 +141,6 @@ Public Class frmTEXT
                     Handles Me.FormClosing
 
         Dim Cancel As Boolean = eventArgs.Cancel
-        Dim CloseReason As System.Windows.Forms.CloseReason = eventArgs.CloseReason
         Dim V As Integer
 
         Cancel = False
@@ -1480,7 +1479,7 @@ L0:
                     Handles mnuPAGE.Click
 
         BLOKSEL = txtRED.SelectionStart     '----вспоминаем
-        Dim dResult As DialogResult = prPAGE.ShowDialog()
+        prPAGE.ShowDialog()
         KURSOR()
 
     End Sub
@@ -1567,8 +1566,7 @@ L0:
 
         Dim TEK1, TEK2, KODS, TEK0 As Integer
         Dim TEKOB As String
-        Dim CFORMAT As New StringFormat
-        CFORMAT = StringFormat.GenericTypographic
+        Dim CFORMAT As StringFormat = StringFormat.GenericTypographic
 
         If HIPAGE = 0 Then      '--выполнить при первом проходе
             Dim PAGEHEIGHT, PAGEWIDTH As Integer
