@@ -32,15 +32,14 @@ Friend Class frmHELP
 	
 	Private Sub txtHELP_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtHELP.KeyPress
 		Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
-		' 27 is Escape.
-		If KeyAscii = 27 Then
+		If KeyAscii = Keys.Escape Then
 			Me.Close()
 		End If
 	End Sub
 
     Private Sub txtISTO_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtISTO.KeyPress
         Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
-        If KeyAscii = 27 Then
+        If KeyAscii = Keys.Escape Then
             Me.Close()
         End If
     End Sub

@@ -1747,7 +1747,7 @@ L0:
         KEY = eventArgs.KeyData
         RAZBOR()
         If GORI = True Then
-            If KEY = 262160 Or KEY = 65554 Or KEY = 18 Then
+            If KEY = (Keys.Alt Or Keys.Menu) Or KEY = (Keys.Shift Or Keys.Menu) Or KEY = Keys.Menu Then
                 'HOME, END, UP, DOWN, ALT
                 KURGORI()
             End If
